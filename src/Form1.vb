@@ -68,6 +68,12 @@ Public Class Form1
         Dim search As New DataGridViewRow
         Dim BruSti As New DataGridViewCellStyle
 
+        ' dt starts with no columns; each row added below holds the name and the user.
+        If dt.Columns.Count = 0 Then
+            dt.Columns.Add("Name0")
+            dt.Columns.Add("User_Name0")
+        End If
+
         'Actual connection information
         Try
             connection.ConnectionString = connectionString
@@ -188,6 +194,10 @@ Public Class Form1
                 table.Locale = System.Globalization.CultureInfo.InvariantCulture
                 dataAdapter.Fill(table)
                 bindingSource1.DataSource = table
+                ' Mono's DataGridView maps its columns to the table only when its DataSource is set
+                ' again after the BindingSource gets the table; otherwise the rows show empty cells.
+                dgv_PCobjs.DataSource = Nothing
+                dgv_PCobjs.DataSource = bindingSource1
             Else
                 ' Later searches fill the same table, so new rows are added to those already shown
                 ' until the grid is cleared.
