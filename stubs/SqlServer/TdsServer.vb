@@ -207,18 +207,14 @@ Public Class TdsServer
             Return answer.ToArray()
         End If
         ' A column whose values are all whole numbers is sent as INT, or BIGINT when one does not fit;
-        ' any other column as NVARCHAR.
+        ' any other column, one of NULLs only too, as NVARCHAR (size 0 here).
         Dim sizes(names.Count - 1) As Integer
         For c As Integer = 0 To names.Count - 1
-            sizes(c) = 4
-            For Each row As Object() In rows
-                If IsDBNull(row(c)) Then Continue For
-                If Not TypeOf row(c) Is Long Then
-                    sizes(c) = 0
-                    Exit For
-                End If
-                If CLng(row(c)) > Integer.MaxValue OrElse CLng(row(c)) < Integer.MinValue Then sizes(c) = 8
-            Next
+            Dim column As Integer = c
+            Dim values As Object() = rows.Select(Function(row) row(column)).Where(Function(v) Not IsDBNull(v)).ToArray()
+            If values.Length > 0 AndAlso values.All(Function(v) TypeOf v Is Long) Then
+                sizes(c) = If(values.All(Function(v) CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue), 4, 8)
+            End If
         Next
         answer.Writer.Write(CByte(&H81))
         answer.Writer.Write(CUShort(names.Count))
