@@ -156,9 +156,9 @@ Public Class Form1
                 End If
             Else 'Use SQL authentication
                 If My.Settings.UsePort = True Then 'Use port number
-                    connectionString = "Server=" & My.Settings.sccm_server & "," & My.Settings.port_number & ";Database=" & My.Settings.sccm_site & ";User Id=" & My.Settings.SQL_user & ";Password=" & My.Settings.SQL_password
+                    connectionString = "Server=" & My.Settings.sccm_server & "," & My.Settings.port_number & ";Database=" & My.Settings.sccm_site & ";User Id=" & My.Settings.SQL_user & ";Password=" & Options.UnprotectPassword(My.Settings.SQL_password)
                 Else 'Use standard DB port number
-                    connectionString = "Server=" & My.Settings.sccm_server & ";Database=" & My.Settings.sccm_site & ";User Id=" & My.Settings.SQL_user & ";Password=" & My.Settings.SQL_password
+                    connectionString = "Server=" & My.Settings.sccm_server & ";Database=" & My.Settings.sccm_site & ";User Id=" & My.Settings.SQL_user & ";Password=" & Options.UnprotectPassword(My.Settings.SQL_password)
                 End If
             End If
 
@@ -206,9 +206,11 @@ Public Class Form1
 
             'Resize the master DataGridView columns to fit the newly loaded data
             dgv_PCobjs.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCellsExceptHeader)
+            Return True
 
         Catch ex As SqlClient.SqlException
             MsgBox(Err.Description)
+            Return False
         End Try
     End Function
 
@@ -219,10 +221,12 @@ Public Class Form1
             btn_loadObjs.Enabled = False
             UpdateStatusText("Loading data please wait..")
             'MOD 29/04-17: Changed to execute the GetData sub, to load the computer objects into the Main Datagrid.
-            Call GetData(GetConnectionString(tbx_initialer.Text), My.Settings.UseWinCred, My.Settings.UsePort, False)
-
-            'Done loading, ready for more.
-            UpdateStatusText("Loading done")
+            If GetData(GetConnectionString(tbx_initialer.Text), My.Settings.UseWinCred, My.Settings.UsePort, False) Then
+                'Done loading, ready for more.
+                UpdateStatusText("Loading done")
+            Else
+                UpdateStatusText("[ERROR] Loading failed")
+            End If
             btn_loadObjs.Enabled = True
         Catch ex As Exception
             UpdateStatusText("[ERROR] " & Err.Description)
@@ -262,6 +266,8 @@ Public Class Form1
 
         ' Draw the string onto the user interface        
         e.Graphics.DrawString(rowNumber, fontToUse, SystemBrushes.ControlText, rect, sf)
+        fontToUse.Dispose()
+        sf.Dispose()
     End Sub
 
     '[1.9] Closes the program
@@ -316,13 +322,18 @@ Public Class Form1
             Dim strname As String = strHeader.Split(":")(1)
 
             'Populate the GridView. Fetch the person that is calling for pre-population.
+            Dim loaded As Boolean
             Me.Invoke(Sub()
-                          Call GetData(GetConnectionString(strname), My.Settings.UseWinCred, My.Settings.UsePort, False)
+                          loaded = GetData(GetConnectionString(strname), My.Settings.UseWinCred, My.Settings.UsePort, False)
                       End Sub)
 
             'Update the user
             Me.Invoke(Sub()
-                          UpdateStatusText("Loading of data for the user '" & strname & "' done.")
+                          If loaded Then
+                              UpdateStatusText("Loading of data for the user '" & strname & "' done.")
+                          Else
+                              UpdateStatusText("[ERROR] Loading of data for the user '" & strname & "' failed.")
+                          End If
                       End Sub)
         End If
     End Sub

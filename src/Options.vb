@@ -1,7 +1,7 @@
 Public Class Options
     ''' <summary>
     ''' Setting the GetSet properties raises each box's TextChanged, which writes the same value
-    ''' straight back into My.Settings, so loading does not change stored values.
+    ''' straight back into My.Settings (the password encrypted again), so loading changes no value.
     ''' </summary>
     Private Sub Options_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CenterForm(Me, Form1)
@@ -9,7 +9,7 @@ Public Class Options
         GetSetSCCMServer = My.Settings.sccm_server
         GetSetSCCMsite = My.Settings.sccm_site
         GetSetSQLUserName = My.Settings.SQL_user
-        GetSetSQLPassword = My.Settings.SQL_password
+        GetSetSQLPassword = UnprotectPassword(My.Settings.SQL_password)
         GetSetPort = My.Settings.port_number
         ' When S4BEnabled is True this raises CheckedChanged, which calls Form1.ToggleS4B(True)
         ' again each time the dialog opens.
@@ -119,8 +119,23 @@ Public Class Options
     End Property
 
     Private Sub tbx_sqlpassword_TextChanged(sender As Object, e As EventArgs) Handles tbx_sqlpassword.TextChanged
-        My.Settings.SQL_password = GetSetSQLPassword
+        My.Settings.SQL_password = ProtectPassword(GetSetSQLPassword)
     End Sub
+
+    ' The password is stored encrypted for the current user (DPAPI), so the settings file does not
+    ' show it.
+    Public Shared Function ProtectPassword(ByVal password As String) As String
+        Return Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(password), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+    End Function
+
+    Public Shared Function UnprotectPassword(ByVal stored As String) As String
+        Try
+            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(stored), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+        Catch ex As Exception
+            ' The empty default, or a password saved before it was encrypted, is read as it stands.
+            Return stored
+        End Try
+    End Function
 
     Public Property GetSetSQLPassword() As Object
         Get

@@ -55,6 +55,7 @@ Public Class DatabaseTests
                        Dim shown As List(Of String) = MessageBoxesOf(Sub() Search("jdoe"))
                        Assert.Single(shown)
                        Assert.True(MainForm.btn_loadObjs.Enabled)
+                       Assert.EndsWith("] [ERROR] Loading failed", MainForm.ToolStripStatusLabel1.Text)
                        Assert.Equal(0, MainForm.dgv_PCobjs.Rows.Count)
                    End Sub)
     End Sub

@@ -24,6 +24,11 @@ Public Class SkypeTests
                        File.AppendAllText(Calls, "sip:jdoe@corp.example" & vbLf)
                        Assert.True(WaitFor(Function() MainForm.ToolStripStatusLabel1.Text.EndsWith("] Loading of data for the user 'jdoe' done.")))
                        Assert.Equal({"LT003", "PC001"}, Hostnames(MainForm.dgv_PCobjs))
+                       Settings.SQL_password = "wrong"
+                       Assert.Single(MessageBoxesOf(Sub()
+                                                        File.AppendAllText(Calls, "sip:asmith@corp.example" & vbLf)
+                                                        Assert.True(WaitFor(Function() MainForm.ToolStripStatusLabel1.Text.EndsWith("] [ERROR] Loading of data for the user 'asmith' failed.")))
+                                                    End Sub))
                        dialog.chc_s4bintegration.Checked = False
                        Assert.False(Form1.S4BEnabled)
                        File.AppendAllText(Calls, "sip:asmith@corp.example" & vbLf)

@@ -50,7 +50,7 @@ Public Class StartAndOptionsTests
                        dialog.tbx_sqlpassword.Text = "pw"
                        dialog.tbx_port.Text = "1444"
                        Assert.Equal({"dbhost", "CM_X02", "reader", "pw", "1444"},
-                                    {Settings.sccm_server, Settings.sccm_site, Settings.SQL_user, Settings.SQL_password, Settings.port_number})
+                                    {Settings.sccm_server, Settings.sccm_site, Settings.SQL_user, Options.UnprotectPassword(Settings.SQL_password), Settings.port_number})
                    End Sub)
     End Sub
 
@@ -68,6 +68,8 @@ Public Class StartAndOptionsTests
                        Settings.Reload()
                        Assert.True(Settings.UseWinCred)
                        Assert.False(Settings.UsePort)
+                       ' The saved password is not the one typed in the box.
+                       Assert.NotEqual(dialog.tbx_sqlpassword.Text, Settings.SQL_password)
                        dialog.chc_wincred.Checked = False
                        dialog.chc_useport.Checked = True
                        Assert.True(dialog.tbx_sqlusername.Enabled AndAlso dialog.tbx_port.Enabled)
