@@ -125,12 +125,12 @@ Public Class Options
     ' The password is stored encrypted for the current user (DPAPI), so the settings file does not
     ' show it.
     Public Shared Function ProtectPassword(ByVal password As String) As String
-        Return Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(password), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+        Return Convert.ToBase64String(ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(password), Nothing, DataProtectionScope.CurrentUser))
     End Function
 
     Public Shared Function UnprotectPassword(ByVal stored As String) As String
         Try
-            Return System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(stored), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
+            Return System.Text.Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(stored), Nothing, DataProtectionScope.CurrentUser))
         Catch ex As Exception
             ' The empty default, or a password saved before it was encrypted, is read as it stands.
             Return stored
