@@ -215,7 +215,7 @@ Public Class Form1
     End Function
 
     '[1.6] Actively search for the computer objects
-    Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_loadObjs.Click
+    Sub btn_loadObjs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_loadObjs.Click
         Try
             'Disable the button and show user that data is loading
             btn_loadObjs.Enabled = False
@@ -244,7 +244,7 @@ Public Class Form1
     ' This code will render a "pre-numbered" column on the left side of the DataGridView that
     ' automatically renumbers after an item is deleted, a row is filtered out, etc.
     '[1.8]
-    Private Sub dgv_PCobjectGrid_RowPrePaint(ByVal sender As Object,
+    Private Sub dgv_PCobjs_RowPostPaint(ByVal sender As Object,
     ByVal e As DataGridViewRowPostPaintEventArgs) Handles dgv_PCobjs.RowPostPaint
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
 
@@ -377,7 +377,7 @@ Public Class Form1
         Return strSQL
     End Function
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btn_cleargrid.Click
+    Private Sub btn_cleargrid_Click(sender As Object, e As EventArgs) Handles btn_cleargrid.Click
         'MOD 27/3-17:
         'The old one will return an error and update the status strip if there is no data present. 
         'MOD 29/04-17: Added the bindingSource1.Datasource.Rows.Clear() to try clear the bindingsource manually.

@@ -40,7 +40,7 @@ Public Class Options
     ''' Needed because the tabs are owner-drawn. Text is drawn 6 pixels from the tab's left edge and
     ''' centred vertically.
     ''' </summary>
-    Private Sub TabControl1_DrawItem(ByVal sender As Object, _
+    Private Sub tab_options_DrawItem(ByVal sender As Object, _
     ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles tab_options.DrawItem
         Dim tp As TabControl = CType(sender, TabControl)
         Dim g As Graphics = e.Graphics
