@@ -221,7 +221,7 @@ Public Class Form1
             btn_loadObjs.Enabled = False
             UpdateStatusText("Loading data please wait..")
             'MOD 29/04-17: Changed to execute the GetData sub, to load the computer objects into the Main Datagrid.
-            If GetData(GetConnectionString(tbx_initialer.Text), My.Settings.UseWinCred, My.Settings.UsePort, False) Then
+            If GetData(GetSelectCommand(tbx_initialer.Text), My.Settings.UseWinCred, My.Settings.UsePort, False) Then
                 'Done loading, ready for more.
                 UpdateStatusText("Loading done")
             Else
@@ -324,7 +324,7 @@ Public Class Form1
             'Populate the GridView. Fetch the person that is calling for pre-population.
             Dim loaded As Boolean
             Me.Invoke(Sub()
-                          loaded = GetData(GetConnectionString(strname), My.Settings.UseWinCred, My.Settings.UsePort, False)
+                          loaded = GetData(GetSelectCommand(strname), My.Settings.UseWinCred, My.Settings.UsePort, False)
                       End Sub)
 
             'Update the user
@@ -352,7 +352,7 @@ Public Class Form1
     End Sub
 
     ' [3] SQL Procedures, functions and what ever else
-    Public Function GetConnectionString(ByVal User As String)
+    Public Function GetSelectCommand(ByVal User As String)
         ' Doubling each apostrophe keeps a name that contains one inside the quoted SQL literal,
         ' so "d'arcy" is sent as 'd''arcy'.
         Dim safeUser As String = Replace(User, "'", "''")
