@@ -291,13 +291,11 @@ Public Class Form1
         Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim vi As System.Version = assembly.GetName().Version
 
-        Dim v As String = vi.ToString()
-
         ' Upgrade copies settings saved under the previous version when the assembly version
         ' changes. Storing the version makes this happen once per version.
         If (Not My.Settings.ApplicationVersion = vi.ToString()) Then
             My.Settings.Upgrade()
-            My.Settings.ApplicationVersion = v
+            My.Settings.ApplicationVersion = vi.ToString()
         End If
     End Sub
 
@@ -309,16 +307,16 @@ Public Class Form1
         ' Index 1 is taken as the caller; conversations with fewer than two participants are
         ' skipped.
         If CallerInfo.Count < 2 Then Exit Sub
-        Dim strtest As String = CallerInfo.Item(1).Contact.Uri
+        Dim strCallerUri As String = CallerInfo.Item(1).Contact.Uri
 
         ' A tel: URI carries a phone number, not an account name to search for.
-        If strtest Like "tel:*" Then
+        If strCallerUri Like "tel:*" Then
             ' Invoke runs the grid and status updates on the form's thread.
             Me.Invoke(Sub()
                           UpdateStatusText("No user found for the incomming caller in Skype.")
                       End Sub)
         Else
-            Dim strHeader As String = strtest.Split("@")(0)
+            Dim strHeader As String = strCallerUri.Split("@")(0)
             Dim strname As String = strHeader.Split(":")(1)
 
             'Populate the GridView. Fetch the person that is calling for pre-population.
@@ -385,7 +383,7 @@ Public Class Form1
             ' When nothing has been searched yet DataSource is Nothing, so .Rows throws and the
             ' status reports it. Clearing keeps the table bound for the next search.
             bindingSource1.DataSource.Rows.Clear()
-        Catch Err As Exception
+        Catch ex As Exception
             UpdateStatusText("No data bound.")
         End Try
     End Sub

@@ -179,7 +179,7 @@ Public Class Options
             ' A 200 ms timeout. An exception, for example from an empty host name, counts as a
             ' failed ping.
             bln_ping = My.Computer.Network.Ping(tbx_sccm_server.Text, 200) 'Test a ping to server
-        Catch bln_ex As Exception
+        Catch ex As Exception
             lbl_SCCMtest.Text = "Failed to ping server"
             lbl_SCCMtest.Visible = True
             Exit Sub
