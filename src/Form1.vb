@@ -20,7 +20,7 @@ Public Class Form1
     Public WithEvents _conv As Conversation
 
 
-    '[1] Main form
+    'Main form
     Private strPath As String = IO.Path.GetDirectoryName(
                         Reflection.Assembly.GetExecutingAssembly.CodeBase
                         ).Remove(0, 6)
@@ -47,7 +47,6 @@ Public Class Form1
         Selector.DataGridView = dgv_PCobjs
     End Sub
 
-    '[1.1]
     ' Prints important messages to the ToolStripStatusLabel1
     Public Sub StatusStrip(Text)
         ToolStripStatusLabel1.Text = Text
@@ -55,7 +54,6 @@ Public Class Form1
     End Sub
 
 
-    '[1.2]
     Public Sub HentDataSCCM2(ByVal SCCMServerName As String, ByVal SiteCode As String)
         Dim connectionString As String = "Server=" & SCCMServerName & ";Database=" & SiteCode & ";trusted_connection=True"
         Dim connection As New System.Data.SqlClient.SqlConnection
@@ -109,7 +107,6 @@ Public Class Form1
         End Try
     End Sub
 
-    '[1.3]
     Public Overridable Function IsDestinationReachable(ByVal hostnameOrAddress As String)
         Dim PingOK As Boolean = False
         Try
@@ -134,14 +131,14 @@ Public Class Form1
         Return PingOK
     End Function
 
-    '[1.4] Saves user settings
+    'Saves user settings
     Private Sub Form1_Close(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
         ' Restored at the next load.
         My.Settings.FormSize = Me.Size
         My.Settings.Save()
     End Sub
 
-    '[1.5] Populates the datagrid with data
+    'Populates the datagrid with data
     Public Function GetData(ByVal selectCommand As String, ByVal SCCMServer As String, ByVal SCCMSite As String, ByVal Test As Boolean)
         Try
             ' Specify a connection string
@@ -214,7 +211,7 @@ Public Class Form1
         End Try
     End Function
 
-    '[1.6] Actively search for the computer objects
+    'Actively search for the computer objects
     Sub btn_loadObjs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_loadObjs.Click
         Try
             'Disable the button and show user that data is loading
@@ -235,7 +232,7 @@ Public Class Form1
         End Try
     End Sub
 
-    '[1.7] Opens the options form
+    'Opens the options form
     Private Sub OptionsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OptionsToolStripMenuItem.Click
         'MOD 29/04-17: Changed from calling reset, to simply showing the options form.
         Options.Show()
@@ -243,7 +240,6 @@ Public Class Form1
 
     ' This code will render a "pre-numbered" column on the left side of the DataGridView that
     ' automatically renumbers after an item is deleted, a row is filtered out, etc.
-    '[1.8]
     Private Sub dgv_PCobjs_RowPostPaint(ByVal sender As Object,
     ByVal e As DataGridViewRowPostPaintEventArgs) Handles dgv_PCobjs.RowPostPaint
         Dim dgv As DataGridView = DirectCast(sender, DataGridView)
@@ -270,12 +266,12 @@ Public Class Form1
         sf.Dispose()
     End Sub
 
-    '[1.9] Closes the program
+    'Closes the program
     Private Sub QuitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuitToolStripMenuItem.Click
         Me.Close()
     End Sub
 
-    '[1.10]Update's the status retrieval status. This should be enter for every render between each event
+    'Update's the status retrieval status. This should be enter for every render between each event
     Public Shared Sub UpdateStatusText(ByVal str_StatusText)
         'Update status
         Dim Time As Date = Now.TimeOfDay.ToString
@@ -286,7 +282,7 @@ Public Class Form1
         Application.DoEvents()
     End Sub
 
-    '[1.11] Sets the correct settings verison
+    'Sets the correct settings verison
     Private Sub SetSettingsVersion()
         Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim vi As System.Version = assembly.GetName().Version
@@ -299,7 +295,7 @@ Public Class Form1
         End If
     End Sub
 
-    '[2] Skype for business funtions
+    'Skype for business funtions
     'Runs once something
     Public Sub _ConversationMgr_ConversationAdded(sender As Object, e As ConversationManagerEventArgs) Handles _ConversationMgr.ConversationAdded
         'When a call starts we can collect the information (name & username) of the user that is calling us. 
@@ -336,7 +332,7 @@ Public Class Form1
         End If
     End Sub
 
-    ' [2.1] - Re-evaluate the Skype for business integration
+    'Re-evaluate the Skype for business integration
     Public Sub ToggleS4B(ByVal Enable As Boolean)
         If Enable = True Then
             _LyncClient = LyncClient.GetClient(False)
@@ -349,7 +345,7 @@ Public Class Form1
         End If
     End Sub
 
-    ' [3] SQL Procedures, functions and what ever else
+    'SQL Procedures, functions and what ever else
     Public Function GetSelectCommand(ByVal User As String)
         ' Doubling each apostrophe keeps a name that contains one inside the quoted SQL literal,
         ' so "d'arcy" is sent as 'd''arcy'.
