@@ -63,9 +63,6 @@ Public Class Form1
         Dim navn As String
         Dim bruger As String
 
-        Dim search As New DataGridViewRow
-        Dim BruSti As New DataGridViewCellStyle
-
         ' dt starts with no columns; each row added below holds the name and the user.
         If dt.Columns.Count = 0 Then
             dt.Columns.Add("Name0")
@@ -111,7 +108,7 @@ Public Class Form1
         Dim PingOK As Boolean = False
         Try
             ' Names that do not resolve return False without a ping.
-            Dim host As IPHostEntry = Dns.GetHostEntry(hostnameOrAddress)
+            Dns.GetHostEntry(hostnameOrAddress)
         Catch ex As Exception
             PingOK = False
             Return PingOK
